@@ -153,6 +153,10 @@ Partial Class frmCommand
         Me.WebBrowser1.Size = New System.Drawing.Size(1158, 638)
         Me.WebBrowser1.TabIndex = 0
         '
+        'BackgroundWorker1
+        '
+        Me.BackgroundWorker1.WorkerSupportsCancellation = True
+        '
         'timFocus
         '
         Me.timFocus.Interval = 350

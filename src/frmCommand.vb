@@ -19,17 +19,17 @@ Public Class frmCommand
     Private strSyncFilePath As String
     Private strSyncFileURL As String
     Private longSyncDownloaded As Long
-    Private FilePaths As ArrayList
-    Private FileNames As ArrayList
-    Private FileSizes As ArrayList
-    Private FileMd5s As ArrayList
+    Private FilePaths As New ArrayList
+    Private FileNames As New ArrayList
+    Private FileSizes As New ArrayList
+    Private FileMd5s As New ArrayList
     Dim intTimFocusLoop As Integer
 
     Private Sub delSetText(ByVal TheText As String)
         WebBrowser1.Navigate2(TheText)
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strLaunch As String = "http://cdn.launchhost.example/launch/stable.xml"
 
         For Each strArg As String In My.Application.CommandLineArgs
@@ -142,7 +142,7 @@ Public Class frmCommand
         Application.Run(frmDisplay01)
     End Sub
 
-    Private Sub frmCommand_Resize(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub frmCommand_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Select Case Me.WindowState
             Case System.Windows.Forms.FormWindowState.Normal
                 If ShowDisplayScreenToolStripMenuItem.Checked = True Then
@@ -642,7 +642,7 @@ Public Class frmCommand
 
 #Region "frmDisplay01"
 
-    Private Sub frmCommand_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+    Private Sub frmCommand_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
         ' save program settings
         My.Settings.CommandLeft = Me.Left
@@ -701,7 +701,7 @@ Public Class frmCommand
 #Region "cclisongselect"
 
     Dim strLocalUsrPath As String
-    Dim UsrPaths As ArrayList
+    Dim UsrPaths As New ArrayList
 
     Delegate Sub del_UsrUploadComplete(ByVal cancelled As Boolean, ByVal text As String)
 

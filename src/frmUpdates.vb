@@ -15,7 +15,7 @@ Public Class frmUpdates
     Dim UpdateLocalPath As String
 
     Private Sub frmUpdates_FormClosed(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
-        Me.Dispose()
+        Me.BeginInvoke(New MethodInvoker(AddressOf Dispose))
     End Sub
 
     Private Sub frmUpdates_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
