@@ -1,12 +1,12 @@
 Public Class frmPPControls
 
-    Private Sub frmPPControls_Shown(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.Shown
-        AddHandler PPview.Exited, AddressOf PPview_Exited
+    Private Sub frmPPControls_VisibleChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Me.VisibleChanged
+        If Visible Then AddHandler PPview.Exited, AddressOf PPview_Exited
     End Sub
 
     ' The viewer runs on its own; when it exits, the controls go with it.
     Private Sub PPview_Exited(ByVal sender As Object, ByVal e As System.EventArgs)
-        BeginInvoke(New MethodInvoker(AddressOf Close))
+        Try : BeginInvoke(New MethodInvoker(AddressOf Close)) : Catch : End Try
     End Sub
 
     Private Sub cmdEndShow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdEndShow.Click
