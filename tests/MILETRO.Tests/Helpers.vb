@@ -88,15 +88,11 @@ Friend Module Ui
         Return e
     End Function
 
-    Function Field(ByVal owner As Object, ByVal name As String) As Object
-        Return owner.GetType().BaseType.GetField(name, Hidden).GetValue(owner)
-    End Function
-
-    ' Answers an open-file dialog with the files given, as a user choosing them would.
+    ' Answers an open-file dialog with the files given, typed into it as a user would.
     Sub ChooseFiles(ByVal dialogForm As Form, ByVal files As String())
         Dim dialog As Object = dialogForm.GetType().GetField("owner", Hidden).GetValue(dialogForm)
-        GetType(FileDialog).GetField("fileNames", Hidden).SetValue(dialog, files)
-        dialogForm.DialogResult = DialogResult.OK
+        CType(GetType(FileDialog).GetField("fileNameComboBox", Hidden).GetValue(dialog), ComboBox).Text = String.Join(" ", files.Select(Function(f) """" & f & """"))
+        CType(GetType(FileDialog).GetField("openSaveButton", Hidden).GetValue(dialog), Button).PerformClick()
     End Sub
 
     Function TempFile(ByVal name As String, ByVal size As Integer) As String
