@@ -45,10 +45,20 @@ Friend Module Ui
                          End Try
                          done.Set()
                      End Sub)
-            done.Wait()
+            ' A message box that the test did not expect would hold the UI thread for ever: close it and fail.
+            While Not done.Wait(TimeSpan.FromSeconds(60))
+                For Each box In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.GetType().Name = "MessageBoxForm").ToArray()
+                    failure = New Exception("Unanswered message box: " & MessageText(box))
+                    box.BeginInvoke(New Action(AddressOf box.Close))
+                Next
+            End While
         End Using
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
+
+    Function MessageText(ByVal box As Form) As String
+        Return CStr(box.GetType().GetField("msgbox_text", Hidden).GetValue(box))
+    End Function
 
     ' Lets the program's timers, invokes and threads go on until the condition holds.
     Function WaitFor(ByVal condition As Func(Of Boolean), Optional ByVal seconds As Double = 20) As Boolean
@@ -129,7 +139,7 @@ Friend Class Modals
             If Handled.Contains(form) OrElse Not form.Visible Then Continue For
             If form.GetType().Name = "MessageBoxForm" Then
                 Handled.Add(form)
-                Texts.Add(CStr(form.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(form)))
+                Texts.Add(MessageText(form))
                 form.BeginInvoke(New Action(Sub() form.DialogResult = Answer))
             ElseIf form.GetType().Name = DialogType Then
                 Handled.Add(form)

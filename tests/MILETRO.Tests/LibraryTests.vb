@@ -27,6 +27,21 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
+    Public Sub SignOut_CancelsARunningSyncAndDropsThePartlyDownloadedFile()
+        Run(Sub()
+                Dim window As frmCommand = Command()
+                Settings.SyncSetting = "default"
+                File.Copy(TempFile("sync-large.mp4", 4000000), Path.Combine(LiveData, "library", "sync-large.mp4"), True)
+                ClickLink(window.WebBrowser1, "Sync library")
+                Assert.True(WaitFor(Function() window.BackgroundWorker1.IsBusy))
+                ClickLink(window.WebBrowser1, "Sign out")
+                Assert.True(WaitFor(Function() Not window.BackgroundWorker1.IsBusy AndAlso Not window.PanelSync.Visible))
+                Assert.False(File.Exists(SyncLocalPath & "sync-large.mp4") OrElse File.Exists(SyncLocalPath & "part_sync-large.mp4"))
+                File.Delete(Path.Combine(LiveData, "library", "sync-large.mp4"))
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub SyncOff_ManualSyncOffersTheSettingsAndAutomaticSyncStaysSilent()
         Run(Sub()
                 Dim window As frmCommand = Command()
