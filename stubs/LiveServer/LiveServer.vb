@@ -118,6 +118,7 @@ Module LiveServer
                 line.Append(ChrW(b))
             End If
         Loop
+        If lines.Count = 0 Then Throw New IOException("An empty request.")
         Dim first As String() = lines(0).Split(" "c)
         req.Method = first(0)
         req.Target = first(1)
