@@ -16,7 +16,7 @@ Public Class LibraryTests
                 File.WriteAllText(SyncLocalPath & "sync-kept.jpg", "already here")
                 File.Delete(SyncLocalPath & "sync-new.jpg")
                 ClickLink(window.WebBrowser1, "Sync library")
-                Assert.True(WaitFor(Function() File.Exists(SyncLocalPath & "sync-new.jpg") AndAlso Not window.PanelSync.Visible))
+                Assert.True(WaitFor(Function() File.Exists(SyncLocalPath & "sync-new.jpg") AndAlso Not window.timSyncAgain.Enabled AndAlso Not window.BackgroundWorker1.IsBusy))
                 Assert.Equal(File.ReadAllBytes(Path.Combine(server, "sync-new.jpg")), File.ReadAllBytes(SyncLocalPath & "sync-new.jpg"))
                 Assert.Equal("already here", File.ReadAllText(SyncLocalPath & "sync-kept.jpg"))
                 Using answers As New Modals()
@@ -31,6 +31,9 @@ Public Class LibraryTests
         Run(Sub()
                 Dim window As frmCommand = Command()
                 Settings.SyncSetting = "default"
+                For Each synced In Directory.GetFiles(Path.Combine(LiveData, "library"))
+                    File.Copy(synced, SyncLocalPath & Path.GetFileName(synced), True)
+                Next
                 File.Copy(TempFile("sync-large.mp4", 4000000), Path.Combine(LiveData, "library", "sync-large.mp4"), True)
                 ClickLink(window.WebBrowser1, "Sync library")
                 Assert.True(WaitFor(Function() window.BackgroundWorker1.IsBusy))
