@@ -36,7 +36,7 @@ Module LiveServer
 
     Private Class Answer
         Public Status As Integer = 200
-        Public ContentType As String = "text/html; charset=utf-8"
+        Public ContentType As String
         Public Body As Byte()
         Public Sub New(ByVal status As Integer, ByVal text As String, Optional ByVal contentType As String = "text/plain; charset=utf-8")
             Me.Status = status
@@ -206,8 +206,13 @@ Module LiveServer
         Return New Answer(200, "<html><head><title>" & title & "</title></head><body><h1>" & title & "</h1>" & vbCrLf & body.ToString() & "</body></html>", "text/html; charset=utf-8")
     End Function
 
-    Private Function WebAppPage(ByVal page As String, ByVal query As NameValueCollection) As Answer
+    ' The two sync links carry the library list URL; the client cuts 12 characters off their end.
+    Private Function SyncLinks() As String
         Dim syncList As String = WebApp & "/synclist.php?library=main"
+        Return Link(syncList & "&win=libsyncauto", "Sync library automatically", True) & Link(syncList & "&win=libsyncmanual", "Sync library", True)
+    End Function
+
+    Private Function WebAppPage(ByVal page As String, ByVal query As NameValueCollection) As Answer
         Dim body As New StringBuilder
         Select Case page
             Case "", "/"
@@ -219,8 +224,7 @@ Module LiveServer
                 body.Append(Link(WebApp & "/display.php?win=display", "Open display screen", True))
                 body.Append(Link(WebApp & "/command.php?win=previewon", "Preview on", True))
                 body.Append(Link(WebApp & "/command.php?win=previewoff", "Preview off", True))
-                body.Append(Link(syncList & "&win=libsyncauto", "Sync library automatically", True))
-                body.Append(Link(syncList & "&win=libsyncmanual", "Sync library", True))
+                body.Append(SyncLinks())
                 body.Append(Link(WebApp & "/library.php?win=medialib", "Media library", True))
                 body.Append(Link(WebApp & "/portal.php?win=portal", "Portal", True))
                 body.Append(Link(WebApp & "/command.php?win=dbimport", "Import database", True))
@@ -241,8 +245,7 @@ Module LiveServer
                 For Each name In Presentations()
                     body.Append(Link("file:///" & LocalMedia & name & "&win=pppreview", "Preview " & name, True))
                 Next
-                body.Append(Link(syncList & "&win=libsyncauto", "Sync library automatically", True))
-                body.Append(Link(syncList & "&win=libsyncmanual", "Sync library", True))
+                body.Append(SyncLinks())
                 body.Append(Link(WebApp & "/portal.php?win=portal", "Portal", True))
                 Return HtmlPage("Media library", body)
             Case "/display.php"
