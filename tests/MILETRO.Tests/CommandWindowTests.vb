@@ -89,6 +89,25 @@ Public Class CommandWindowTests
     End Sub
 
     <Fact>
+    Public Sub Settings_LeftAtTheirDefaultsAreReadBackAfterASave()
+        Run(Sub()
+                ' A new settings store under Mono, as a new user has: nothing in it was ever assigned.
+                Dim store As String = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName())
+                Dim before As String = Environment.GetEnvironmentVariable("XDG_DATA_HOME")
+                Environment.SetEnvironmentVariable("XDG_DATA_HOME", store)
+                Try
+                    Dim saved As New MILETRO.My.MySettings
+                    Assert.Equal("default", saved.SyncSetting)
+                    saved.Save()
+                    Assert.Equal("default", New MILETRO.My.MySettings().SyncSetting)
+                Finally
+                    Environment.SetEnvironmentVariable("XDG_DATA_HOME", before)
+                    Directory.Delete(store, True)
+                End Try
+            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Updates_FromHelpMenuSayUpToDateCannotConnectOrShowTheNewVersion()
         Run(Sub()
                 Dim window As frmCommand = Command()
