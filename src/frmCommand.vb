@@ -131,6 +131,7 @@ Public Class frmCommand
             DisplayZoom = My.Settings.PreviewScale
         End If
 
+        frmDisplay01.StartPosition = FormStartPosition.Manual
         frmDisplay01.Width = Display1Width
         frmDisplay01.Height = Display1Height
         frmDisplay01.Left = Display1Left
@@ -139,7 +140,11 @@ Public Class frmCommand
         frmDisplay01.WebBrowser1.Visible = False
 
 
-        Application.Run(frmDisplay01)
+        Try
+            Application.Run(frmDisplay01)
+        Finally
+            frmDisplay01.Dispose()
+        End Try
     End Sub
 
     Private Sub frmCommand_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize

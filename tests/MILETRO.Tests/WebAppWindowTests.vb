@@ -5,9 +5,10 @@ Imports MILETRO
 Public Class WebAppWindowTests
 
     <Fact>
-    Public Sub DisplayLink_OpensDisplayScreenOnItsOwnThreadOnTheSecondMonitor()
+    Public Sub DisplayLink_OpensDisplayScreenOnItsOwnThreadOnTheSecondMonitorAndReplacesTheOldOne()
         Run(Sub()
                 Dim window As frmCommand = Command()
+                If Not frmDisplay01State Then window.ShowDisplayScreenToolStripMenuItem.PerformClick()
                 ClickLink(window.WebBrowser1, "Open display screen")
                 Dim display As frmDisplay01 = Nothing
                 Assert.True(WaitFor(Function()
@@ -16,8 +17,16 @@ Public Class WebAppWindowTests
                                     End Function))
                 Dim second As Rectangle = Screen.AllScreens.First(Function(s) Not s.Primary).Bounds
                 Assert.Equal(second, New Rectangle(Display1Left, Display1Top, Display1Width, Display1Height))
-                Assert.Equal(second.Size, display.Size)
+                Assert.Equal(second, display.Bounds)
                 Assert.True(display.InvokeRequired)
+
+                ' Opened again, the new display window takes the place of the old one.
+                Dim first As frmDisplay01 = display
+                ClickLink(window.WebBrowser1, "Open display screen")
+                Assert.True(WaitFor(Function()
+                                        Dim shown = Application.OpenForms.OfType(Of frmDisplay01)().Where(Function(f) f.Visible).ToArray()
+                                        Return shown.Length = 1 AndAlso shown(0) IsNot first
+                                    End Function))
             End Sub)
     End Sub
 
