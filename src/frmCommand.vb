@@ -565,6 +565,11 @@ Public Class frmCommand
             lblSyncProgress.Visible = False
             lblSyncFileName.Visible = False
             PanelSync.Visible = False
+            FilePaths.Clear()
+            FileNames.Clear()
+            FileSizes.Clear()
+            FileMd5s.Clear()
+            Exit Sub
         Else
 
             FileSystem.Rename(SyncLocalPath & "part_" & GetFileNameFromPath(FilePaths(0).ToString), SyncLocalPath & GetFileNameFromPath(FilePaths(0).ToString))

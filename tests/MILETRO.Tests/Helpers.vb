@@ -11,7 +11,7 @@ Imports MILETRO
 Friend Module Ui
     Private ReadOnly Work As New BlockingCollection(Of Action)
     Private UiThread As Thread
-    Private Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+    Friend Const Hidden As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
 
     Public ReadOnly LiveData As String = Environment.GetEnvironmentVariable("LIVE_DATA")
 

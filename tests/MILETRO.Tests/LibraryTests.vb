@@ -27,20 +27,30 @@ Public Class LibraryTests
     End Sub
 
     <Fact>
-    Public Sub SignOut_CancelsARunningSyncAndDropsThePartlyDownloadedFile()
+    Public Sub SignOut_StopsARunningSyncAndDropsThePartlyDownloadedFile()
         Run(Sub()
                 Dim window As frmCommand = Command()
                 Settings.SyncSetting = "default"
                 For Each synced In Directory.GetFiles(Path.Combine(LiveData, "library"))
                     File.Copy(synced, SyncLocalPath & Path.GetFileName(synced), True)
                 Next
-                File.Copy(TempFile("sync-large.mp4", 4000000), Path.Combine(LiveData, "library", "sync-large.mp4"), True)
+                Dim large As String() = {"sync-large.mp4", "sync-large2.mp4"}
+                For Each name In large
+                    File.Copy(TempFile(name, 4000000), Path.Combine(LiveData, "library", name), True)
+                Next
                 ClickLink(window.WebBrowser1, "Sync library")
                 Assert.True(WaitFor(Function() window.BackgroundWorker1.IsBusy))
                 ClickLink(window.WebBrowser1, "Sign out")
                 Assert.True(WaitFor(Function() Not window.BackgroundWorker1.IsBusy AndAlso Not window.PanelSync.Visible))
-                Assert.False(File.Exists(SyncLocalPath & "sync-large.mp4") OrElse File.Exists(SyncLocalPath & "part_sync-large.mp4"))
-                File.Delete(Path.Combine(LiveData, "library", "sync-large.mp4"))
+                WaitFor(Function() False, 1)
+                Assert.False(window.BackgroundWorker1.IsBusy Or window.PanelSync.Visible)
+                For Each name In large
+                    Assert.False(File.Exists(SyncLocalPath & name) OrElse File.Exists(SyncLocalPath & "part_" & name))
+                    File.Delete(Path.Combine(LiveData, "library", name))
+                Next
+                For Each list In {"FilePaths", "FileNames", "FileSizes", "FileMd5s"}
+                    Assert.Empty(CType(GetType(frmCommand).GetField(list, Hidden).GetValue(window), ArrayList))
+                Next
             End Sub)
     End Sub
 
