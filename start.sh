@@ -6,7 +6,7 @@ dotnet build -nologo -v q -clp:NoSummary src/MILETRO.vbproj >/dev/null || exit 1
 trap 'kill $LIVE_PID' EXIT
 library=$RUN/server/library
 if [ -z "$(ls -A "$library")" ]; then
-    printf 'Welcome to ZenmeNo Live\n' > "$library/Welcome.pptx"
+    printf 'Welcome to the live service\n' > "$library/Welcome.pptx"
     printf 'Sunrise over the hills\n' > "$library/Sunrise.jpg"
     printf 'Opening song lyrics\n' > "$library/Opening.txt"
 fi

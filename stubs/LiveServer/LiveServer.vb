@@ -20,7 +20,7 @@ Module LiveServer
     Private Const WebApp As String = "http://live.example/live"
     Private Const UploadHost As String = "upload.live.example"
     Private Const UploadMaxFileSize As Integer = 1048576
-    Private Const Installer As String = "ZenmeNoLiveSetup-"
+    Private Const Installer As String = "LiveClientSetup-"
 
     Private Data As String
     Private Certificate As X509Certificate2
@@ -164,12 +164,12 @@ Module LiveServer
     End Function
 
     Private Function LaunchFile(ByVal dev As Boolean) As Answer
-        Return New Answer(200, "<?xml version=""1.0"" encoding=""utf-8""?><launch><title>ZenmeNo Live</title><version>" & If(dev, "3.1-dev", "3.0") &
+        Return New Answer(200, "<?xml version=""1.0"" encoding=""utf-8""?><launch><title>Live service</title><version>" & If(dev, "3.1-dev", "3.0") &
             "</version><url>" & WebApp & "</url><server>live.example</server><UploadServer>" & UploadHost &
             "</UploadServer><UploadMaxFileSize>" & UploadMaxFileSize & "</UploadMaxFileSize></launch>", "text/xml")
     End Function
 
-    ' The newest installer in the updates folder, named ZenmeNoLiveSetup-<version>.exe, is the update.
+    ' The newest installer in the updates folder, named LiveClientSetup-<version>.exe, is the update.
     Private Function UpdateFiles(ByVal urlPath As String) As Answer
         Dim folder As String = Path.Combine(Data, "updates")
         If urlPath <> "/updates/win.xml" Then Return ServeFile(Path.Combine(folder, Path.GetFileName(urlPath)))
@@ -179,8 +179,8 @@ Module LiveServer
             If Version.TryParse(Path.GetFileNameWithoutExtension(file).Substring(Installer.Length), v) AndAlso (newest Is Nothing OrElse v > newest) Then newest = v
         Next
         If newest Is Nothing Then Return New Answer(404, "No update has been published.")
-        Return New Answer(200, "<?xml version=""1.0"" encoding=""utf-8""?><update><title>ZenmeNo Live " & newest.ToString() & "</title><version>" & newest.ToString() &
-            "</version><desc>ZenmeNo Live client " & newest.ToString() & " is available.</desc><url>http://cdn.updates.example/updates/" & Installer & newest.ToString() & ".exe</url></update>", "text/xml")
+        Return New Answer(200, "<?xml version=""1.0"" encoding=""utf-8""?><update><title>Live client " & newest.ToString() & "</title><version>" & newest.ToString() &
+            "</version><desc>Live client " & newest.ToString() & " is available.</desc><url>http://cdn.updates.example/updates/" & Installer & newest.ToString() & ".exe</url></update>", "text/xml")
     End Function
 
     Private Function ServeFile(ByVal file As String) As Answer

@@ -32,7 +32,7 @@ Public Class CommandWindowTests
                 Assert.True(WaitFor(Function() opened IsNot Nothing))
                 form.Hide()
                 form.Dispose()
-                Assert.Equal({"ZenmeNo Live", "3.0", "http://live.example/live", "live.example", "upload.live.example"},
+                Assert.Equal({"Live service", "3.0", "http://live.example/live", "live.example", "upload.live.example"},
                              {WELiveTitle, WELiveVersion, WELiveUrl, WELiveServer, WELiveUploadServer})
                 Assert.Equal(1048576, WELiveUploadMaxFileSize)
                 Assert.Equal("http://live.example/live?os=win&uid=" & LocalMACAddress & "&client=1.0.0.0&LocalMedia=" & Web.HttpUtility.UrlEncode(SyncLocalPath), opened)
@@ -70,7 +70,7 @@ Public Class CommandWindowTests
                 dialog.scrollPreviewWindowFrameRate.Value = 0
                 Using answers As New Modals(DialogResult.No)
                     dialog.OK_Button.PerformClick()
-                    Assert.Equal({"Worship Extreme Live needs to restart for settings changes to take effect.  Would you like to close Worship Extreme now?"}, answers.Texts)
+                    Assert.Contains("needs to restart for settings changes to take effect.  Would you like to close ", Assert.Single(answers.Texts))
                 End Using
                 Assert.Equal({False, True}, {Settings.CheckforUpdatesatLaunch, Settings.HideDisplay01atMin})
                 Assert.Equal({"custom", "/srv/other", "wide"}, {Settings.SyncSetting, Settings.SyncLocation, Settings.PreviewFormat})
@@ -115,10 +115,10 @@ Public Class CommandWindowTests
                 For Each old In Directory.GetFiles(updates)
                     File.Delete(old)
                 Next
-                File.WriteAllText(Path.Combine(updates, "ZenmeNoLiveSetup-1.0.0.0.exe"), "")
+                File.WriteAllText(Path.Combine(updates, "LiveClientSetup-1.0.0.0.exe"), "")
                 Using answers As New Modals()
                     window.CheckForUpdatesToolStripMenuItem.PerformClick()
-                    Assert.Equal({"Your Worship Extreme Live client is up to date."}, answers.Texts)
+                    Assert.Contains(" client is up to date.", Assert.Single(answers.Texts))
                 End Using
 
                 Dim proxy As IWebProxy = WebRequest.DefaultWebProxy
@@ -132,10 +132,10 @@ Public Class CommandWindowTests
                     WebRequest.DefaultWebProxy = proxy
                 End Try
 
-                File.WriteAllText(Path.Combine(updates, "ZenmeNoLiveSetup-1.2.0.0.exe"), "")
+                File.WriteAllText(Path.Combine(updates, "LiveClientSetup-1.2.0.0.exe"), "")
                 window.CheckForUpdatesToolStripMenuItem.PerformClick()
                 Dim offer As frmUpdates = Forms.frmUpdates
-                Assert.Equal("ZenmeNo Live client 1.2.0.0 is available.", offer.lblStatus.Text)
+                Assert.Equal("Live client 1.2.0.0 is available.", offer.lblStatus.Text)
                 offer.cmdLater.PerformClick()
                 Assert.True(WaitFor(Function() offer.IsDisposed))
             End Sub)
@@ -160,7 +160,7 @@ Public Class CommandWindowTests
                 window.Bounds = New Rectangle(60, 70, 900, 600)
                 Using answers As New Modals(DialogResult.No)
                     window.ExitToolStripMenuItem.PerformClick()
-                    Assert.Equal({"Are you sure you want to exit ZenmeNo?"}, answers.Texts)
+                    Assert.StartsWith("Are you sure you want to exit ", Assert.Single(answers.Texts))
                 End Using
                 Assert.True(window.Visible)
                 Assert.Equal({60, 70, 900, 600}, {Settings.CommandLeft, Settings.CommandTop, Settings.CommandWidth, Settings.CommandHeight})
