@@ -147,11 +147,6 @@ Public Class frmCommand
         End Try
     End Sub
 
-    ' Under Mono an abort that lands while the display thread handles a message is reported here;
-    ' left to the default, it would close every window. The abort goes on when this returns.
-    Private Sub DisplayAborted(ByVal sender As Object, ByVal e As ThreadExceptionEventArgs)
-    End Sub
-
     Private Sub frmCommand_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         Select Case Me.WindowState
             Case System.Windows.Forms.FormWindowState.Normal
@@ -205,10 +200,12 @@ Public Class frmCommand
         If e.bstrUrl.Contains("win=display") Then
             ' ===================================================
             If Display01Thread.IsAlive Then
-                AddHandler Application.ThreadException, AddressOf DisplayAborted
-                Display01Thread.Abort()
+                ' The old display thread ends its own message loop, which disposes its window. An abort
+                ' that lands inside a drawing object's Dispose makes Mono free that object twice later.
+                For Each display As frmDisplay01 In Application.OpenForms.OfType(Of frmDisplay01)().ToArray()
+                    display.BeginInvoke(New MethodInvoker(AddressOf Application.ExitThread))
+                Next
                 Display01Thread.Join()
-                RemoveHandler Application.ThreadException, AddressOf DisplayAborted
             End If
         ElseIf e.bstrUrl.Contains("win=mspp") Then
             ' ===================================================
