@@ -6,11 +6,14 @@ export RUN=$PWD/.run/test LIVE_PORT=8792
 rm -rf "$RUN/server" "$RUN/public"
 mkdir -p "$RUN"
 dotnet build -nologo -v q -clp:NoSummary tests/MILETRO.Tests || exit 1
-Xvfb :77 +xinerama -screen 0 1280x800x24 -screen 1 1024x768x24 >/dev/null 2>&1 &
+# Xvfb takes a free display and writes its number once it accepts clients.
+rm -f "$RUN/display"
+Xvfb -displayfd 3 +xinerama -screen 0 1280x800x24 -screen 1 1024x768x24 3>"$RUN/display" >/dev/null 2>&1 &
 XVFB=$!
-export DISPLAY=:77
+for i in $(seq 100); do [ -s "$RUN/display" ] && break; sleep 0.2; done
+export DISPLAY=:$(cat "$RUN/display")
 . stubs/setup.sh || exit 1
-trap 'kill $LIVE_PID $XVFB' EXIT
+trap 'kill $LIVE_PID $XVFB; wait $XVFB' EXIT
 export LIVE_DATA=$RUN/server
 dotnet test --no-build tests/MILETRO.Tests 2>&1 | tee "$RUN/test.log"
 exit "${PIPESTATUS[0]}"

@@ -18,7 +18,8 @@ Public Class CommandWindowTests
                 splash.Show()
                 Assert.Equal("Version: 1.0.0.0", splash.Version.Text)
                 Assert.True(WaitFor(Function() splash.IsDisposed))
-                Assert.Equal(New Rectangle(120, 90, 800, 560), Forms.frmCommand.Bounds)
+                ' The X server reports earlier moves of the window after these; its last report holds.
+                Assert.True(WaitFor(Function() Forms.frmCommand.Bounds = New Rectangle(120, 90, 800, 560)), Forms.frmCommand.Bounds.ToString())
             End Sub)
     End Sub
 
