@@ -27,6 +27,12 @@ Public Class WebAppWindowTests
                                         Dim shown = Application.OpenForms.OfType(Of frmDisplay01)().Where(Function(f) f.Visible).ToArray()
                                         Return shown.Length = 1 AndAlso shown(0) IsNot first
                                     End Function))
+
+                ' Ended as a new open ends it: a window thread left running is aborted by the test
+                ' domain's unload, and under Mono that can free a drawing object twice.
+                display = OpenForm(Of frmDisplay01)()
+                display.Invoke(New MethodInvoker(AddressOf Application.ExitThread))
+                Assert.True(WaitFor(Function() display.IsDisposed))
             End Sub)
     End Sub
 
