@@ -6,9 +6,10 @@ export RUN=$PWD/.run/test LIVE_PORT=8792
 rm -rf "$RUN/server" "$RUN/public"
 mkdir -p "$RUN"
 dotnet build -nologo -v q -clp:NoSummary tests/MILETRO.Tests || exit 1
-# Xvfb takes a free display and writes its number once it accepts clients.
+# Xvfb takes a free display and writes its number once it accepts clients; -noreset keeps it from
+# resetting when a client leaves, which made a test host's first connection fail now and then.
 rm -f "$RUN/display"
-Xvfb -displayfd 3 +xinerama -screen 0 1280x800x24 -screen 1 1024x768x24 3>"$RUN/display" >/dev/null 2>&1 &
+Xvfb -displayfd 3 -noreset +xinerama -screen 0 1280x800x24 -screen 1 1024x768x24 3>"$RUN/display" >/dev/null 2>&1 &
 XVFB=$!
 for i in $(seq 100); do [ -s "$RUN/display" ] && break; sleep 0.2; done
 export DISPLAY=:$(cat "$RUN/display")
