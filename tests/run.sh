@@ -3,7 +3,7 @@
 # live service stand-in, and runs the tests; the output is kept in .run/test/test.log.
 cd "$(dirname "$0")/.."
 export RUN=$PWD/.run/test LIVE_PORT=8792
-rm -rf "$RUN/server" "$RUN/public" "$RUN/home"
+rm -rf "$RUN/server" "$RUN/public" "$RUN/home" "$RUN/display"
 mkdir -p "$RUN/home"
 dotnet build -nologo -v q -clp:NoSummary tests/MILETRO.Tests || exit 1
 # From here on the tests have a home of their own, so that nothing kept in the user's counts: Mono's
@@ -11,7 +11,6 @@ dotnet build -nologo -v q -clp:NoSummary tests/MILETRO.Tests || exit 1
 export NUGET_PACKAGES=${NUGET_PACKAGES:-$HOME/.nuget/packages} HOME=$RUN/home
 # Xvfb takes a free display and writes its number once it accepts clients; -noreset keeps it from
 # resetting when a client leaves, which made a test host's first connection fail now and then.
-rm -f "$RUN/display"
 Xvfb -displayfd 3 -noreset +xinerama -screen 0 1280x800x24 -screen 1 1024x768x24 3>"$RUN/display" >/dev/null 2>&1 &
 XVFB=$!
 for i in $(seq 100); do [ -s "$RUN/display" ] && break; sleep 0.2; done
