@@ -31,7 +31,7 @@ Public Class WebAppWindowTests
                 ' Ended as a new open ends it: a window thread left running is aborted by the test
                 ' domain's unload, and under Mono that can free a drawing object twice.
                 display = OpenForm(Of frmDisplay01)()
-                display.Invoke(New MethodInvoker(AddressOf Application.ExitThread))
+                display.BeginInvoke(New MethodInvoker(AddressOf Application.ExitThread))
                 Assert.True(WaitFor(Function() display.IsDisposed))
             End Sub)
     End Sub
