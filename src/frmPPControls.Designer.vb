@@ -42,7 +42,7 @@ Partial Class frmPPControls
         Me.FormBorderStyle = System.Windows.Forms.FormBorderStyle.FixedToolWindow
         Me.Name = "frmPPControls"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "ZenmeNo Live | PowerPoint"
+        Me.Text = "Live | PowerPoint"
         Me.TopMost = True
         Me.ResumeLayout(False)
 

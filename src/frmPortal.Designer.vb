@@ -41,7 +41,7 @@ Partial Class frmPortal
         Me.Controls.Add(Me.AxWebBrowser1)
         Me.Name = "frmPortal"
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
-        Me.Text = "ZenmeNo Live | Portal"
+        Me.Text = "Live | Portal"
         CType(Me.AxWebBrowser1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
 
