@@ -199,7 +199,7 @@ Public Class frmCommand
 
         If e.bstrUrl.Contains("win=display") Then
             ' ===================================================
-            If Display01Thread.IsAlive Then
+            If Display01Thread IsNot Nothing AndAlso Display01Thread.IsAlive Then
                 ' The old display thread ends its own message loop, which disposes its window. An abort
                 ' that lands inside a drawing object's Dispose makes Mono free that object twice later.
                 For Each display As frmDisplay01 In Application.OpenForms.OfType(Of frmDisplay01)().ToArray()
@@ -311,7 +311,7 @@ Public Class frmCommand
             Dim buffer(4095) As Byte
             Dim bytesRead As Integer = res.GetResponseStream().Read(buffer, 0, 4096)
             downloadSize += bytesRead
-            Dim percent As Integer = CInt((downloadSize * 100 / length))
+            Dim percent As Integer = If(length > 0, CInt((downloadSize * 100 / length)), 0)
             Me.Invoke(delChangeTexts, New Object() {length, downloadSize, percent, speedInBytes})
 
             If (bytesRead = 0) Then
@@ -546,7 +546,7 @@ Public Class frmCommand
     Public Function GetMD5(ByVal filePath As String)
         Dim hash As Byte()
         Dim md5 As New MD5CryptoServiceProvider
-        Dim fs As New FileStream(filePath, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
+        Dim fs As FileStream
 
         fs = New FileStream(filePath, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
         md5.ComputeHash(fs)
@@ -700,13 +700,17 @@ Public Class frmCommand
     Delegate Sub PreviewPicSafe()
     Public preview_bmp
     Public Sub UpdatePreview()
-        Me.PicPreview.Image = preview_bmp
+        'The picture box paints a copy, so the worker's next drawing into preview_bmp never meets its painting
+        Dim shown As Image = Me.PicPreview.Image
+        Me.PicPreview.Image = preview_bmp.Clone()
+        If shown IsNot Nothing Then shown.Dispose()
     End Sub
 
     Private Sub BackgroundPreview_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundPreview.DoWork
         Dim g As Graphics = Nothing
         g = Graphics.FromImage(preview_bmp)
         g.CopyFromScreen(Display1Left, Display1Top, 0, 0, New Size(Display1Width, Display1Height))
+        g.Dispose()
         Dim del_preview As New PreviewPicSafe(AddressOf UpdatePreview)
         Me.Invoke(del_preview)
     End Sub
@@ -752,6 +756,8 @@ Public Class frmCommand
         success = _Upload.BeginUpload()
 
         If success <> True Then
+            MessageBox.Show(_Upload.LastErrorText, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Me.Invoke(New del_UsrUploadComplete(AddressOf UsrUploadComplete), New Object() {False, "Upload Error"})
             Exit Sub
         End If
 

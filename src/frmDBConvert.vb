@@ -55,7 +55,7 @@ Public Class frmDBConvert
       upload.Path = "/"
 
       upload.AddParam("key", modPublic.LocalMACAddress & "_" & modPublic.TimeToUnix(Date.Now) & IO.Path.GetExtension(strPath))
-      upload.AddParam("acl", "public-read")
+      upload.AddParam("acl", "private")
       upload.AddParam("success_action_status", "201")
       upload.AddParam("x-amz-storage-class", "REDUCED_REDUNDANCY")
 
@@ -73,7 +73,7 @@ Public Class frmDBConvert
 
          client.CachePolicy = policy
          Try
-            result = client.DownloadString("http://" & WELiveUploadServer & "/client_win_dbconvert.php?session=" & LocalMACAddress & "&dbtype=" & strDBType & "&amazonurl=" & HttpUtility.UrlEncode(doc.GetElementsByTagName("Location").Item(0).InnerText) & "&size=" & My.Computer.FileSystem.GetFileInfo(strPath).Length)
+            result = client.DownloadString("https://" & WELiveUploadServer & "/client_win_dbconvert.php?session=" & LocalMACAddress & "&dbtype=" & strDBType & "&amazonurl=" & HttpUtility.UrlEncode(doc.GetElementsByTagName("Location").Item(0).InnerText) & "&size=" & My.Computer.FileSystem.GetFileInfo(strPath).Length)
             If result = "complete" Then
                lblUploadStatus.Text = "Upload Complete!  Please allow 5-15 mins for your database to import."
             Else

@@ -2,9 +2,9 @@ Public Class frmDisplay01
     Dim intrefreshalready As Integer
     Private Sub frmDisplay01_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
 
-        ' Every close request is cancelled, so this window is never destroyed; it is only shown or
-        ' hidden by the update timer.
-        e.Cancel = True
+        ' The user's close requests are cancelled, so this window is only shown or hidden by the
+        ' update timer; an application exit or a system shutdown closes it.
+        If e.CloseReason = CloseReason.UserClosing Then e.Cancel = True
 
     End Sub
 

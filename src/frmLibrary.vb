@@ -125,17 +125,21 @@ Public Class frmLibrary
         upload.Port = 443
         upload.Ssl = True
         upload.Path = "/"
-        upload.AddParam("key", LocalMACAddress & "_" & TimeToUnix(DateTime.Now) & System.IO.Path.GetExtension(strBackgroundUploadPath))
+        upload.AddParam("key", LocalMACAddress & "_" & TimeToUnix(DateTime.Now) & "_" & Guid.NewGuid().ToString("N") & System.IO.Path.GetExtension(strBackgroundUploadPath))
         upload.AddParam("acl", "public-read")
         upload.AddParam("success_action_status", "201")
         upload.AddParam("x-amz-storage-class", "REDUCED_REDUNDANCY")
 
         success = upload.BeginUpload
-        If success = False Then Exit Sub
+        If success = False Then
+            MessageBox.Show(upload.LastErrorText, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Invoke(New del_UploadComplete(AddressOf UploadComplete), False, "Upload Error")
+            Exit Sub
+        End If
 
         Dim d1 As New del_UploadUpdateDownloadText(AddressOf UploadUpdateDownloadText)
         While upload.UploadInProgress
-            If BackgroundUpload.CancellationPending Then Exit While
+            If BackgroundUpload.CancellationPending Then upload.AbortUpload() : Exit While
 
             Invoke(d1, upload.NumBytesSent, upload.TotalUploadSize, upload.PercentUploaded, "")
             upload.SleepMs(100)
@@ -158,7 +162,7 @@ Public Class frmLibrary
             Dim noCachePolicy As New System.Net.Cache.HttpRequestCachePolicy(System.Net.Cache.HttpRequestCacheLevel.BypassCache)
             wcUploads.CachePolicy = noCachePolicy
             Try
-                UploadUrl = wcUploads.DownloadString("http://" & WELiveUploadServer & "/client_win.php?session=" & LocalMACAddress & "&dir=" & UploadDirs.Item(0) & "&amazonurl=" & Web.HttpUtility.UrlEncode(doc.GetElementsByTagName("Location").Item(0).InnerText) & "&filename=" & Web.HttpUtility.UrlEncode(System.IO.Path.GetFileName(strBackgroundUploadPath)) & "&size=" & My.Computer.FileSystem.GetFileInfo(strBackgroundUploadPath).Length)
+                UploadUrl = wcUploads.DownloadString("https://" & WELiveUploadServer & "/client_win.php?session=" & LocalMACAddress & "&dir=" & UploadDirs.Item(0) & "&amazonurl=" & Web.HttpUtility.UrlEncode(doc.GetElementsByTagName("Location").Item(0).InnerText) & "&filename=" & Web.HttpUtility.UrlEncode(System.IO.Path.GetFileName(strBackgroundUploadPath)) & "&size=" & My.Computer.FileSystem.GetFileInfo(strBackgroundUploadPath).Length)
                 If UploadUrl = "complete" Then
                     Invoke(d, False, "Upload Complete")
                 Else
@@ -175,6 +179,7 @@ Public Class frmLibrary
         End If
     End Sub
     Private Sub timUploadAgain_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timUploadAgain.Tick
+        If BackgroundUpload.IsBusy Then Exit Sub
         lblUploadtoLibrary.Visible = False
         progressSync.Visible = True
         lblCancel.Visible = True

@@ -30,15 +30,15 @@ Public NotInheritable Class frmSplash
             End
         End If
 
-        'Set the sounds to off for the default IE browser control
-        With Microsoft.Win32.Registry.CurrentUser.OpenSubKey("AppEvents\Schemes\Apps\Explorer\Navigating\.Current", True)
+        'Set the sounds to off for the default IE browser control (the key is made where the profile has none)
+        With Microsoft.Win32.Registry.CurrentUser.CreateSubKey("AppEvents\Schemes\Apps\Explorer\Navigating\.Current")
             .SetValue(Nothing, "", Microsoft.Win32.RegistryValueKind.ExpandString)
             .Close()
         End With
 
-        'Set Active X Controls to On for the IE control - so we can load the IE Players
+        'Set Active X Controls not marked safe to Prompt for the IE control - so the IE Players load once the user allows them
         With Microsoft.Win32.Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings\Zones\2", True)
-            .SetValue("1201", 0, Microsoft.Win32.RegistryValueKind.DWord)
+            .SetValue("1201", 1, Microsoft.Win32.RegistryValueKind.DWord)
             .Close()
         End With
 

@@ -36,7 +36,7 @@ Public Class frmUpdates
             Dim policy As New HttpRequestCachePolicy(HttpRequestCacheLevel.BypassCache)
             nsReader.CachePolicy = policy
 
-            Dim UpdateInfo As String = nsReader.DownloadString("http://cdn.updates.example/updates/win.xml")
+            Dim UpdateInfo As String = nsReader.DownloadString("https://cdn.updates.example/updates/win.xml")
 
             Dim xmlObject As New Xml.XmlDocument
             xmlObject.LoadXml(UpdateInfo)
@@ -109,7 +109,8 @@ Public Class frmUpdates
 
 
         Try
-            request = DirectCast(System.Net.WebRequest.Create(UpdateUrl), HttpWebRequest)
+            'The installer is fetched over HTTPS whatever scheme the update file names
+            request = DirectCast(System.Net.WebRequest.Create(New UriBuilder(UpdateUrl) With {.Scheme = Uri.UriSchemeHttps, .Port = -1}.Uri), HttpWebRequest)
             response = DirectCast(request.GetResponse(), HttpWebResponse)
         Catch ex As Exception
             MessageBox.Show(
@@ -139,7 +140,7 @@ Public Class frmUpdates
             buffer = New Byte(4096 - 1) {}
             read = response.GetResponseStream().Read(buffer, 0, 4096)
             position += read
-            percent = CInt((position * 100) / length)
+            percent = If(length > 0, CInt((position * 100) / length), 0)
             Invoke(New ChangeTextsSafe(AddressOf ChangeTexts), length, position, percent, speed)
             If read = 0 Then
                 Exit Do
@@ -164,6 +165,8 @@ Public Class frmUpdates
         Try
             Invoke(completeDelegate, False)
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Invoke(New DownloadCompleteSafe(AddressOf DownloadComplete), True)
         End Try
 
 

@@ -174,6 +174,7 @@ Module modPublic
 
     Public Function TimeToUnix(ByVal dteDate As DateTime) As String
 
+        dteDate = dteDate.ToUniversalTime()
         If dteDate.IsDaylightSavingTime Then
             dteDate = DateAdd(DateInterval.Hour, -1, dteDate)
         End If

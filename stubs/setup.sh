@@ -23,9 +23,12 @@ key "$HKLM/software/classes/powerpoint.application/clsid" "<value name=\"\" type
 key "$HKLM/software/classes/clsid/$CLSID/localserver32" "<value name=\"\" type=\"string\">&quot;$ROOT/stubs/Viewer/bin/Debug/net48/Viewer.exe&quot; /AUTOMATION</value>"
 
 if [ ! -f "$RUN/server.pfx" ]; then
-    openssl req -x509 -newkey rsa:2048 -nodes -keyout "$RUN/key.pem" -out "$RUN/cert.pem" -days 3650 -subj /CN=uploads.example 2>/dev/null
+    openssl req -x509 -newkey rsa:2048 -nodes -keyout "$RUN/key.pem" -out "$RUN/cert.pem" -days 3650 -subj /CN=uploads.example \
+        -addext "subjectAltName=DNS:uploads.example,DNS:media-uploads.example,DNS:cdn.updates.example,DNS:upload.live.example" 2>/dev/null
     openssl pkcs12 -export -legacy -in "$RUN/cert.pem" -inkey "$RUN/key.pem" -out "$RUN/server.pfx" -passout pass:
 fi
+# The program checks the certificate of the hosts it reaches over HTTPS: Mono trusts the stand-in's.
+cert-sync --quiet --user "$RUN/cert.pem" >/dev/null
 mono "$ROOT/stubs/LiveServer/bin/Debug/net48/LiveServer.exe" "$LIVE_PORT" "$RUN/server" "$RUN/server.pfx" > "$RUN/server.log" 2>&1 &
 LIVE_PID=$!
 for i in $(seq 50); do (echo > "/dev/tcp/127.0.0.1/$LIVE_PORT") 2>/dev/null && break; sleep 0.2; done

@@ -44,6 +44,7 @@ Namespace Chilkat
         Private ReadOnly Params As New List(Of KeyValuePair(Of String, String))
         Private ReadOnly Files As New List(Of KeyValuePair(Of String, String))
         Private ReadOnly Heartbeat As New Diagnostics.Stopwatch
+        Private Aborting As Boolean
 
         Public Sub AddParam(ByVal name As String, ByVal value As String)
             Params.Add(New KeyValuePair(Of String, String)(name, value))
@@ -70,6 +71,11 @@ Namespace Chilkat
             worker.Start()
             Return True
         End Function
+
+        ' Ends the upload in progress at its next write.
+        Public Sub AbortUpload()
+            Aborting = True
+        End Sub
 
         Public Function BlockingUpload() As Boolean
             UploadInProgress = True
@@ -152,6 +158,7 @@ Namespace Chilkat
 
         ' Writes a piece of the body, keeps the counts and raises the events; a handler may abort.
         Private Sub Write(ByVal body As Stream, ByVal buffer As Byte(), ByVal count As Integer)
+            If Aborting Then Throw New OperationCanceledException("The upload was aborted.")
             body.Write(buffer, 0, count)
             NumBytesSent += CUInt(count)
             Dim percent As UInteger = CUInt(If(TotalUploadSize = 0, 100, NumBytesSent * 100L \ TotalUploadSize))

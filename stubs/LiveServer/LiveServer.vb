@@ -25,6 +25,7 @@ Module LiveServer
     Private Data As String
     Private Certificate As X509Certificate2
     Private LocalMedia As String = ""
+    Private ReadOnly PrivateObjects As New Concurrent.ConcurrentDictionary(Of String, Boolean)
 
     Private Class Request
         Public Method As String
@@ -313,10 +314,14 @@ Module LiveServer
         Return New Answer(404, "Not found.")
     End Function
 
-    ' A form POST is stored under its key and answered as success_action_status asks.
+    ' A form POST is stored under its key and answered as success_action_status asks; only an object
+    ' sent with the acl public-read may be read by anyone.
     Private Function Storage(ByVal req As Request, ByVal host As String, ByVal urlPath As String) As Answer
         Dim folder As String = Path.Combine(Data, "stored", host)
-        If req.Method <> "POST" Then Return ServeFile(Path.Combine(folder, Path.GetFileName(urlPath)))
+        If req.Method <> "POST" Then
+            If PrivateObjects.ContainsKey(Path.Combine(folder, Path.GetFileName(urlPath))) Then Return New Answer(403, "<Error><Code>AccessDenied</Code></Error>", "application/xml")
+            Return ServeFile(Path.Combine(folder, Path.GetFileName(urlPath)))
+        End If
         Dim fields As List(Of Part) = FormParts(req)
         Dim key As Part = fields.FirstOrDefault(Function(p) p.Name = "key")
         Dim file As Part = fields.FirstOrDefault(Function(p) p.Name = "file" AndAlso p.FileName IsNot Nothing)
@@ -324,6 +329,12 @@ Module LiveServer
         Dim name As String = Path.GetFileName(Encoding.UTF8.GetString(key.Content))
         Directory.CreateDirectory(folder)
         IO.File.WriteAllBytes(Path.Combine(folder, name), file.Content)
+        Dim acl As Part = fields.FirstOrDefault(Function(p) p.Name = "acl")
+        If acl IsNot Nothing AndAlso Encoding.UTF8.GetString(acl.Content) = "public-read" Then
+            PrivateObjects.TryRemove(Path.Combine(folder, name), False)
+        Else
+            PrivateObjects(Path.Combine(folder, name)) = True
+        End If
         Dim status As Part = fields.FirstOrDefault(Function(p) p.Name = "success_action_status")
         Dim code As Integer = If(status Is Nothing, 204, CInt(Encoding.UTF8.GetString(status.Content)))
         Return New Answer(code, "<?xml version=""1.0"" encoding=""UTF-8""?><PostResponse><Location>https://" & host & "/" & XmlText(name) &

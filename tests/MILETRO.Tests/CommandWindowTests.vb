@@ -1,5 +1,6 @@
 Imports System.IO
 Imports System.Net
+Imports Microsoft.Win32
 Imports MILETRO
 
 ' Start, Connect, Client Settings, Updates, About and Exit, through the program's own forms.
@@ -14,10 +15,16 @@ Public Class CommandWindowTests
                 Settings.CommandTop = 90
                 Settings.CommandWidth = 800
                 Settings.CommandHeight = 560
+                ' A profile without the browser's navigation sound key, as a fresh one may be.
+                Dim sound As String = "AppEvents\Schemes\Apps\Explorer\Navigating\.Current"
+                Registry.CurrentUser.DeleteSubKeyTree(sound, False)
                 Dim splash As frmSplash = Forms.frmSplash
                 splash.Show()
                 Assert.Equal("Version: 1.0.0.0", splash.Version.Text)
                 Assert.True(WaitFor(Function() splash.IsDisposed))
+                Assert.Contains("", Registry.CurrentUser.OpenSubKey(sound).GetValueNames())
+                ' Controls not marked safe are not run without the user being asked.
+                Assert.Equal(1, Registry.CurrentUser.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Internet Settings\Zones\2").GetValue("1201"))
                 ' The X server reports earlier moves of the window after these; its last report holds.
                 Assert.True(WaitFor(Function() Forms.frmCommand.Bounds = New Rectangle(120, 90, 800, 560)), Forms.frmCommand.Bounds.ToString())
             End Sub)
@@ -139,6 +146,19 @@ Public Class CommandWindowTests
                 Assert.Equal("Live client 1.2.0.0 is available.", offer.lblStatus.Text)
                 offer.cmdLater.PerformClick()
                 Assert.True(WaitFor(Function() offer.IsDisposed))
+
+                ' An empty installer (its length is 0) downloads; it cannot be started, and the user is told.
+                window.CheckForUpdatesToolStripMenuItem.PerformClick()
+                offer = Forms.frmUpdates
+                Using answers As New Modals()
+                    offer.cmdDownloadUpdate.PerformClick()
+                    Assert.True(WaitFor(Function() offer.IsDisposed))
+                    Assert.Single(answers.Texts)
+                End Using
+                ' The update file and the installer come over HTTPS only.
+                Dim served As String = File.ReadAllText(Path.Combine(LiveData, "..", "server.log"))
+                Assert.DoesNotContain("GET http://cdn.updates.example/", served)
+                Assert.Contains("GET https://cdn.updates.example/updates/LiveClientSetup-1.2.0.0.exe", served)
             End Sub)
     End Sub
 

@@ -13,8 +13,11 @@ Public Class ImportTests
                 dialog.Show()
                 dialog.UploadDatabase(database, "WE2")
                 Assert.Equal("Upload Complete!  Please allow 5-15 mins for your database to import.", dialog.lblUploadStatus.Text)
-                Assert.Contains(Directory.GetFiles(Path.Combine(LiveData, "databases"), LocalMACAddress & "_WE2_*"),
-                                Function(kept) File.ReadAllBytes(kept).SequenceEqual(File.ReadAllBytes(database)))
+                Dim kept As String = Directory.GetFiles(Path.Combine(LiveData, "databases"), LocalMACAddress & "_WE2_*").Single(Function(f) File.ReadAllBytes(f).SequenceEqual(File.ReadAllBytes(database)))
+                ' The database is not world-readable where it is stored, and the server hears of it over HTTPS.
+                Dim stored As String = "https://uploads.example/" & Path.GetFileName(kept).Substring(LocalMACAddress.Length + 5)
+                Assert.Equal(Net.HttpStatusCode.Forbidden, CType(Assert.Throws(Of Net.WebException)(Function() New Net.WebClient().DownloadData(stored)).Response, Net.HttpWebResponse).StatusCode)
+                Assert.Contains("GET https://upload.live.example/client_win_dbconvert.php?session=" & LocalMACAddress & "&", File.ReadAllText(Path.Combine(LiveData, "..", "server.log")))
 
                 dialog.txtDBLocation.Text = ""
                 Using answers As New Modals()
@@ -30,7 +33,7 @@ Public Class ImportTests
         Run(Sub()
                 ClickLink(Command().WebBrowser1, "Media library")
                 Dim library As frmLibrary = Forms.frmLibrary
-                Dim files As String() = {TempFile("upload-one.jpg", 5000), TempFile("upload-two.mp4", 70000), TempFile("upload-big.jpg", 1048577)}
+                Dim files As String() = {TempFile("upload-one.mp4", 5000), TempFile("upload-two.mp4", 70000), TempFile("upload-three.mp4", 3000), TempFile("upload-big.jpg", 1048577)}
                 Dim output As TextWriter = Console.Out
                 Dim written As New StringWriter
                 Console.SetOut(written)
@@ -44,11 +47,22 @@ Public Class ImportTests
                 Finally
                     Console.SetOut(output)
                 End Try
-                For Each sent In files.Take(2)
+                For Each sent In files.Take(3)
                     Assert.Equal(File.ReadAllBytes(sent), File.ReadAllBytes(Path.Combine(LiveData, "library", Path.GetFileName(sent))))
+                    ' Each is stored under a key of its own, not overwritten by the next one sent in the same second.
+                    Assert.Contains(Directory.GetFiles(Path.Combine(LiveData, "stored", "media-uploads.example")), Function(kept) File.ReadAllBytes(kept).SequenceEqual(File.ReadAllBytes(sent)))
                 Next
                 Assert.False(File.Exists(Path.Combine(LiveData, "library", "upload-big.jpg")))
                 Assert.Contains("MediaBrowserRefresh();", written.ToString())
+
+                ' A file gone before its upload starts: the user is told, and the queue ends.
+                Dim gone As String = TempFile("upload-gone.jpg", 100)
+                Using answers As New Modals(DialogResult.OK, "DialogForm", Sub(dialog) ChooseFiles(dialog, {gone}))
+                    ClickLink(library.AxWebBrowser1, "Upload to Images")
+                    File.Delete(gone)
+                    Assert.True(WaitFor(Function() library.lblSyncFileName.Text = "Upload Error" AndAlso library.lblUploadtoLibrary.Visible))
+                    Assert.Single(answers.Texts)
+                End Using
             End Sub)
     End Sub
 

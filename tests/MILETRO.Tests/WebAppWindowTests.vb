@@ -7,7 +7,13 @@ Public Class WebAppWindowTests
     <Fact>
     Public Sub DisplayLink_OpensDisplayScreenOnItsOwnThreadOnTheSecondMonitorAndReplacesTheOldOne()
         Run(Sub()
+                ' A command window that has never opened a display screen.
+                Dim fresh As New frmCommand
+                RaiseNewWindow3(fresh.WebBrowser1, WELiveUrl & "/display.php?win=display")
+                fresh.Dispose()
+
                 Dim window As frmCommand = Command()
+                Settings.PreviewLiveRefreshRate = 5
                 If Not frmDisplay01State Then window.ShowDisplayScreenToolStripMenuItem.PerformClick()
                 ClickLink(window.WebBrowser1, "Open display screen")
                 Dim display As frmDisplay01 = Nothing
@@ -19,6 +25,9 @@ Public Class WebAppWindowTests
                 Assert.Equal(second, New Rectangle(Display1Left, Display1Top, Display1Width, Display1Height))
                 Assert.Equal(second, display.Bounds)
                 Assert.True(display.InvokeRequired)
+                ' The live preview shows a picture of its own, not the one its worker draws into.
+                Assert.True(WaitFor(Function() window.PicPreview.Image IsNot Nothing))
+                Assert.NotSame(window.preview_bmp, window.PicPreview.Image)
 
                 ' Opened again, the new display window takes the place of the old one.
                 Dim first As frmDisplay01 = display
@@ -33,6 +42,15 @@ Public Class WebAppWindowTests
                 display = OpenForm(Of frmDisplay01)()
                 display.BeginInvoke(New MethodInvoker(AddressOf Application.ExitThread))
                 Assert.True(WaitFor(Function() display.IsDisposed))
+
+                ' The user cannot close the display screen, but the system's shutdown can.
+                Dim closing As New frmDisplay01
+                For Each reason In {CloseReason.UserClosing, CloseReason.WindowsShutDown}
+                    Dim e As New FormClosingEventArgs(reason, False)
+                    GetType(Form).GetMethod("OnFormClosing", Hidden).Invoke(closing, {e})
+                    Assert.Equal(reason = CloseReason.UserClosing, e.Cancel)
+                Next
+                closing.Dispose()
             End Sub)
     End Sub
 
