@@ -165,7 +165,7 @@ Public Class frmUpdates
         Try
             Invoke(completeDelegate, False)
         Catch ex As Exception
-            MessageBox.Show(ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+            MessageBox.Show("An error occurred while starting the update. " & ex.GetBaseException().Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
             Invoke(New DownloadCompleteSafe(AddressOf DownloadComplete), True)
         End Try
 
