@@ -319,8 +319,10 @@ Module LiveServer
     Private Function Storage(ByVal req As Request, ByVal host As String, ByVal urlPath As String) As Answer
         Dim folder As String = Path.Combine(Data, "stored", host)
         If req.Method <> "POST" Then
-            If PrivateObjects.ContainsKey(Path.Combine(folder, Path.GetFileName(urlPath))) Then Return New Answer(403, "<Error><Code>AccessDenied</Code></Error>", "application/xml")
-            Return ServeFile(Path.Combine(folder, Path.GetFileName(urlPath)))
+            Dim requested As String = Path.Combine(folder, Path.GetFileName(urlPath))
+            Dim isPrivate As Boolean
+            If PrivateObjects.TryGetValue(requested, isPrivate) AndAlso isPrivate Then Return New Answer(403, "<Error><Code>AccessDenied</Code></Error>", "application/xml")
+            Return ServeFile(requested)
         End If
         Dim fields As List(Of Part) = FormParts(req)
         Dim key As Part = fields.FirstOrDefault(Function(p) p.Name = "key")
@@ -328,13 +330,10 @@ Module LiveServer
         If key Is Nothing OrElse file Is Nothing Then Return New Answer(400, "<Error><Message>A key and a file are required.</Message></Error>", "application/xml")
         Dim name As String = Path.GetFileName(Encoding.UTF8.GetString(key.Content))
         Directory.CreateDirectory(folder)
-        IO.File.WriteAllBytes(Path.Combine(folder, name), file.Content)
+        Dim stored As String = Path.Combine(folder, name)
+        IO.File.WriteAllBytes(stored, file.Content)
         Dim acl As Part = fields.FirstOrDefault(Function(p) p.Name = "acl")
-        If acl IsNot Nothing AndAlso Encoding.UTF8.GetString(acl.Content) = "public-read" Then
-            PrivateObjects.TryRemove(Path.Combine(folder, name), False)
-        Else
-            PrivateObjects(Path.Combine(folder, name)) = True
-        End If
+        PrivateObjects(stored) = acl Is Nothing OrElse Encoding.UTF8.GetString(acl.Content) <> "public-read"
         Dim status As Part = fields.FirstOrDefault(Function(p) p.Name = "success_action_status")
         Dim code As Integer = If(status Is Nothing, 204, CInt(Encoding.UTF8.GetString(status.Content)))
         Return New Answer(code, "<?xml version=""1.0"" encoding=""UTF-8""?><PostResponse><Location>https://" & host & "/" & XmlText(name) &
