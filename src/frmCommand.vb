@@ -29,7 +29,7 @@ Public Class frmCommand
         WebBrowser1.Navigate2(TheText)
     End Sub
 
-    Private Sub Form1_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmCommand_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim strLaunch As String = "http://cdn.launchhost.example/launch/stable.xml"
 
         For Each strArg As String In My.Application.CommandLineArgs

@@ -8,7 +8,7 @@ Public Class frmDisplay01
 
     End Sub
 
-    Private Sub Form2_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub frmDisplay01_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         intrefreshalready = 0
 
     End Sub
