@@ -15,7 +15,7 @@ Public Class frmCommand
     'global variables
     Public Delegate Sub DownloadCompleteSafe(ByVal cancelled As Boolean)
     Public Delegate Sub ChangeTextsSafe(ByVal length As Long, ByVal position As Long, ByVal percent As Integer, ByVal speed As Double)
-    Private dblTotalDownloadSize As Long
+    Private longTotalDownloadSize As Long
     Private strSyncFilePath As String
     Private strSyncFileURL As String
     Private longSyncDownloaded As Long
@@ -369,12 +369,12 @@ Public Class frmCommand
 
         Dim strPptPath As String
         Try
-            Dim isNET As RegistryKey
-            Dim maHandler As String
-            isNET = Registry.LocalMachine.OpenSubKey("SOFTWARE\Classes\PowerPoint.Application\CLSID", False)
-            maHandler = isNET.GetValue("")
-            isNET = Registry.LocalMachine.OpenSubKey("Software\Classes\CLSID\" & maHandler & "\LocalServer32", False)
-            strPptPath = isNET.GetValue("")
+            Dim regKey As RegistryKey
+            Dim strClsid As String
+            regKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\Classes\PowerPoint.Application\CLSID", False)
+            strClsid = regKey.GetValue("")
+            regKey = Registry.LocalMachine.OpenSubKey("Software\Classes\CLSID\" & strClsid & "\LocalServer32", False)
+            strPptPath = regKey.GetValue("")
 
             strPptPath = strPptPath.Replace(Chr(34), "")
             strPptPath = strPptPath.Replace(" /AUTOMATION", "")
@@ -506,7 +506,7 @@ Public Class frmCommand
         End Try
 
 
-        dblTotalDownloadSize = 0
+        longTotalDownloadSize = 0
 
         ' clean up files
 
@@ -521,7 +521,7 @@ Public Class frmCommand
                 i = i - 1
 
             Else
-                dblTotalDownloadSize = dblTotalDownloadSize + FileSizes(i)
+                longTotalDownloadSize = longTotalDownloadSize + FileSizes(i)
 
             End If
             If i = FileNames.Count - 1 Then
@@ -531,7 +531,7 @@ Public Class frmCommand
 
 
         If FileNames.Count > 0 Then
-            progressSync.Maximum = dblTotalDownloadSize + 1
+            progressSync.Maximum = longTotalDownloadSize + 1
             longSyncDownloaded = 0
             timSyncAgain.Enabled = True
         Else

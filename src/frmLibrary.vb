@@ -4,7 +4,7 @@ Public Class frmLibrary
     Dim UploadPaths As New ArrayList
     Dim UploadDirs As New ArrayList
 
-    Private Sub UploadUpdateDownloadText(ByVal NumBytesSent As UInt32, ByVal TotalUploadSize As UInt32, ByVal PercentUploaded As UInt32, ByVal strText As String)
+    Private Sub UploadUpdateText(ByVal NumBytesSent As UInt32, ByVal TotalUploadSize As UInt32, ByVal PercentUploaded As UInt32, ByVal strText As String)
         If strText = "" Then
             lblSyncFileName.Text = "Uploading """ & System.IO.Path.GetFileName(strBackgroundUploadPath) & """ (" & FormatFileSize(My.Computer.FileSystem.GetFileInfo(strBackgroundUploadPath).Length) & ")"
             lblSyncProgress.Text = FormatFileSize(NumBytesSent) & " of " & FormatFileSize(TotalUploadSize)
@@ -13,7 +13,7 @@ Public Class frmLibrary
             lblSyncFileName.Text = strText
         End If
     End Sub
-    Public Delegate Sub del_UploadUpdateDownloadText(ByVal NumBytesSent As UInt32, ByVal TotalUploadSize As UInt32, ByVal PercentUploaded As UInt32, ByVal strText As String)
+    Public Delegate Sub del_UploadUpdateText(ByVal NumBytesSent As UInt32, ByVal TotalUploadSize As UInt32, ByVal PercentUploaded As UInt32, ByVal strText As String)
     Private Sub UploadComplete(ByVal cancelled As Boolean, ByVal text As String)
         lblSyncFileName.Text = text
         If cancelled Then
@@ -117,8 +117,8 @@ Public Class frmLibrary
         Dim upload As New Chilkat.Upload
         Dim wcUploads As New System.Net.WebClient
         Dim success As Boolean
-        Dim d As del_UploadComplete
-        Dim UploadUrl As String = ""
+        Dim delUploadComplete As del_UploadComplete
+        Dim UploadResult As String = ""
 
         upload.AddFileReference("file", strBackgroundUploadPath)
         upload.Hostname = "media-uploads.example"
@@ -137,11 +137,11 @@ Public Class frmLibrary
             Exit Sub
         End If
 
-        Dim d1 As New del_UploadUpdateDownloadText(AddressOf UploadUpdateDownloadText)
+        Dim delUploadText As New del_UploadUpdateText(AddressOf UploadUpdateText)
         While upload.UploadInProgress
             If BackgroundUpload.CancellationPending Then upload.AbortUpload() : Exit While
 
-            Invoke(d1, upload.NumBytesSent, upload.TotalUploadSize, upload.PercentUploaded, "")
+            Invoke(delUploadText, upload.NumBytesSent, upload.TotalUploadSize, upload.PercentUploaded, "")
             upload.SleepMs(100)
             Application.DoEvents()
         End While
@@ -152,9 +152,9 @@ Public Class frmLibrary
             Exit Sub
         End If
 
-        d = New del_UploadComplete(AddressOf UploadComplete)
+        delUploadComplete = New del_UploadComplete(AddressOf UploadComplete)
         If upload.UploadSuccess And upload.ResponseStatus = 201 Then
-            Invoke(d1, Nothing, Nothing, Nothing, "Upload Complete. Verify Media...")
+            Invoke(delUploadText, Nothing, Nothing, Nothing, "Upload Complete. Verify Media...")
 
             Dim doc As New Xml.XmlDocument
             doc.LoadXml(System.Text.Encoding.UTF8.GetString(upload.ResponseBody))
@@ -162,20 +162,20 @@ Public Class frmLibrary
             Dim noCachePolicy As New System.Net.Cache.HttpRequestCachePolicy(System.Net.Cache.HttpRequestCacheLevel.BypassCache)
             wcUploads.CachePolicy = noCachePolicy
             Try
-                UploadUrl = wcUploads.DownloadString("https://" & WELiveUploadServer & "/client_win.php?session=" & LocalMACAddress & "&dir=" & UploadDirs.Item(0) & "&amazonurl=" & Web.HttpUtility.UrlEncode(doc.GetElementsByTagName("Location").Item(0).InnerText) & "&filename=" & Web.HttpUtility.UrlEncode(System.IO.Path.GetFileName(strBackgroundUploadPath)) & "&size=" & My.Computer.FileSystem.GetFileInfo(strBackgroundUploadPath).Length)
-                If UploadUrl = "complete" Then
-                    Invoke(d, False, "Upload Complete")
+                UploadResult = wcUploads.DownloadString("https://" & WELiveUploadServer & "/client_win.php?session=" & LocalMACAddress & "&dir=" & UploadDirs.Item(0) & "&amazonurl=" & Web.HttpUtility.UrlEncode(doc.GetElementsByTagName("Location").Item(0).InnerText) & "&filename=" & Web.HttpUtility.UrlEncode(System.IO.Path.GetFileName(strBackgroundUploadPath)) & "&size=" & My.Computer.FileSystem.GetFileInfo(strBackgroundUploadPath).Length)
+                If UploadResult = "complete" Then
+                    Invoke(delUploadComplete, False, "Upload Complete")
                 Else
-                    MsgBox(UploadUrl, MsgBoxStyle.Critical, "Worship Extreme Live")
-                    Invoke(d, False, "Upload Error")
+                    MsgBox(UploadResult, MsgBoxStyle.Critical, "Worship Extreme Live")
+                    Invoke(delUploadComplete, False, "Upload Error")
                 End If
             Catch
                 MsgBox("Unable to connect to server to verify media.", MsgBoxStyle.Critical, "Worship Extreme Live")
-                Invoke(d, False, "Upload Error")
+                Invoke(delUploadComplete, False, "Upload Error")
             End Try
         Else
             MsgBox(upload.LastErrorText, MsgBoxStyle.Critical, "Worship Extreme Live")
-            Invoke(d, False, "Upload Error")
+            Invoke(delUploadComplete, False, "Upload Error")
         End If
     End Sub
     Private Sub timUploadAgain_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles timUploadAgain.Tick

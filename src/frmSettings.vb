@@ -5,14 +5,14 @@ Public Class frmSettings
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         My.Settings.CheckforUpdatesatLaunch = chkUpdatesatLaunch.Checked
         My.Settings.HideDisplay01atMin = chkHideDisplayatMin.Checked
-        Dim txtPreviewFormat As String
+        Dim strPreviewFormat As String
         ' Index 0 is the 16:9 item; every other choice is stored as "full".
         If cboPreviewFormat.SelectedIndex = 0 Then
-            txtPreviewFormat = "wide"
+            strPreviewFormat = "wide"
         Else
-            txtPreviewFormat = "full"
+            strPreviewFormat = "full"
         End If
-        My.Settings.PreviewFormat = txtPreviewFormat
+        My.Settings.PreviewFormat = strPreviewFormat
 
         ' The scale comes from the item text, so the combo labels must keep these numbers.
         If cboPreviewScale.SelectedItem.ToString.Contains("30") Then
@@ -28,7 +28,7 @@ Public Class frmSettings
         End If
 
         'Handle change for sync location
-        Dim tempRestartRequired As Boolean
+        Dim blnRestartRequired As Boolean
         ' The path is stored whichever mode is chosen, so it is still there if custom is picked
         ' again later.
         My.Settings.SyncLocation = txtSyncLocation.Text
@@ -40,17 +40,17 @@ Public Class frmSettings
         ' asking.
         If radSyncDefault.Checked = True Then
             If My.Settings.SyncSetting <> "default" Then
-                tempRestartRequired = True
+                blnRestartRequired = True
             End If
             My.Settings.SyncSetting = "default"
         ElseIf radSyncCustom.Checked = True Then
             If My.Settings.SyncSetting <> "custom" Then
-                tempRestartRequired = True
+                blnRestartRequired = True
             End If
             My.Settings.SyncSetting = "custom"
         ElseIf radSyncNo.Checked = True Then
             If My.Settings.SyncSetting <> "off" Then
-                tempRestartRequired = True
+                blnRestartRequired = True
 
             End If
             My.Settings.SyncSetting = "off"
@@ -60,7 +60,7 @@ Public Class frmSettings
         ' after it runs.
         My.Settings.Save()
 
-        If tempRestartRequired = True Then
+        If blnRestartRequired = True Then
             Dim MyResult As DialogResult
             MyResult = MessageBox.Show(Text:="Worship Extreme Live needs to restart for settings changes to take effect.  Would you like to close Worship Extreme now?", Caption:="Message", Buttons:=MessageBoxButtons.YesNo, _
             Icon:=MessageBoxIcon.Exclamation, DefaultButton:=MessageBoxDefaultButton.Button1)
@@ -125,13 +125,13 @@ Public Class frmSettings
 
     Private Sub cmdChooseSyncLocation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdChooseSyncLocation.Click
         Dim ChooseSyncFolder As New FolderBrowserDialog
-        Dim fileLoc As DialogResult
+        Dim FolderResult As DialogResult
 
         ChooseSyncFolder.Description = "Select a Folder..."
         ChooseSyncFolder.RootFolder = Environment.SpecialFolder.MyComputer
-        fileLoc = ChooseSyncFolder.ShowDialog()
+        FolderResult = ChooseSyncFolder.ShowDialog()
 
-        If fileLoc = Windows.Forms.DialogResult.OK Then
+        If FolderResult = Windows.Forms.DialogResult.OK Then
             txtSyncLocation.Text = ChooseSyncFolder.SelectedPath
         End If
 

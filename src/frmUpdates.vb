@@ -32,11 +32,11 @@ Public Class frmUpdates
 
         Try
             'Checking online if there is an update available
-            Dim nsReader As WebClient = New WebClient
+            Dim wcUpdates As WebClient = New WebClient
             Dim policy As New HttpRequestCachePolicy(HttpRequestCacheLevel.BypassCache)
-            nsReader.CachePolicy = policy
+            wcUpdates.CachePolicy = policy
 
-            Dim UpdateInfo As String = nsReader.DownloadString("https://cdn.updates.example/updates/win.xml")
+            Dim UpdateInfo As String = wcUpdates.DownloadString("https://cdn.updates.example/updates/win.xml")
 
             Dim xmlObject As New Xml.XmlDocument
             xmlObject.LoadXml(UpdateInfo)
@@ -131,7 +131,7 @@ Public Class frmUpdates
         Dim output As New FileStream(UpdateLocalPath, FileMode.Create)
         Dim sw As New Stopwatch
         Dim speed As Double = -1
-        Dim b As Integer = 0
+        Dim cycles As Integer = 0
         Do
             If BackgroundWorker1.CancellationPending Then
                 Exit Do
@@ -147,11 +147,11 @@ Public Class frmUpdates
             End If
             output.Write(buffer, 0, read)
             sw.Stop()
-            b += 1
-            If b >= 5 Then
+            cycles += 1
+            If cycles >= 5 Then
                 speed = 20480 / (sw.ElapsedMilliseconds / 1000.0)
                 sw.Reset()
-                b = 0
+                cycles = 0
             End If
         Loop
         response.GetResponseStream().Close()
