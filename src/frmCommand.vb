@@ -69,12 +69,12 @@ Public Class frmCommand
     Public Sub EnableDisablePreview()
         On Error Resume Next
         If My.Settings.PreviewLiveRefreshRate > 0 And WebBrowser1.LocationURL.Contains("command.php") = True And Screen.AllScreens.Length > 1 And frmDisplay01State = True Then
-            PicPreview.Height = CInt(((Display1Height / Display1Width) * CInt(PicPreview.Width)))
-            PicPreview.Top = Me.Height - (CInt(PicPreview.Height) + 50)
+            PicPreview.Height = CInt((Display1Height / Display1Width) * PicPreview.Width)
+            PicPreview.Top = Me.Height - (PicPreview.Height + 50)
             timPreview.Interval = CInt(1000 / My.Settings.PreviewLiveRefreshRate)
             timPreview.Enabled = True
             PicPreview.Visible = True
-            WebBrowser1.Document.parentWindow.execScript("PreviewHeight=" & CInt(PicPreview.Height + 20) & "; window.onresize();", "JScript")
+            WebBrowser1.Document.parentWindow.execScript("PreviewHeight=" & (PicPreview.Height + 20) & "; window.onresize();", "JScript")
         Else
             timPreview.Enabled = False
             PicPreview.Visible = False
@@ -98,20 +98,14 @@ Public Class frmCommand
     Public Sub LaunchDisplay01(ByVal e As Object)
         e.ppDisp = frmDisplay01.WebBrowser1.Application
 
-        Dim intCounter As Integer = 0
-        Dim Monitors As String = "0"
-
         For Each Monitor As Screen In Screen.AllScreens
             If Monitor.Primary = False Then
-                Monitors = Monitors & "," & Monitor.Bounds.Width & "," & Monitor.Bounds.Height
                 Display1Top = Monitor.Bounds.Top
                 Display1Left = Monitor.Bounds.Left
-                Display1Width = CInt(Monitor.Bounds.Width / 1)
-                Display1Height = CInt(Monitor.Bounds.Height / 1)
+                Display1Width = Monitor.Bounds.Width
+                Display1Height = Monitor.Bounds.Height
                 DisplayZoom = 100
             End If
-            intCounter = intCounter + 1
-
         Next
 
         If (Screen.AllScreens.Length = 1) Then
@@ -162,7 +156,7 @@ Public Class frmCommand
                     frmDisplay01State = False
                 End If
         End Select
-        PicPreview.Top = Me.Height - (CInt(PicPreview.Height) + 50)
+        PicPreview.Top = Me.Height - (PicPreview.Height + 50)
     End Sub
 
 
@@ -394,7 +388,6 @@ Public Class frmCommand
         Catch
         End Try
 
-        Dim intDisplayScreen As Integer = 1
         blnShowingPowerPoint = True
 
         If System.IO.File.Exists(fileName) = False Then
@@ -476,13 +469,8 @@ Public Class frmCommand
 
                 objChildNodes = objParentNode.ChildNodes
 
-                Dim blnFirst As Boolean = True
-
                 For Each objChildNode As Xml.XmlNode In objChildNodes
 
-                    If blnFirst = True Then
-                        blnFirst = False
-                    End If
                     If objChildNode.Name = "path" Then
                         FilePaths.Add(objChildNode.InnerText)
                     ElseIf objChildNode.Name = "name" Then
@@ -560,8 +548,7 @@ Public Class frmCommand
             sb.Append(String.Format("{0:X2}", b))
         Next
 
-        Dim strReturn As String = sb.ToString
-        Return strReturn
+        Return sb.ToString
     End Function
 
     Private Sub DownloadComplete(ByVal cancelled As Boolean)
@@ -707,8 +694,7 @@ Public Class frmCommand
     End Sub
 
     Private Sub BackgroundPreview_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundPreview.DoWork
-        Dim g As Graphics = Nothing
-        g = Graphics.FromImage(preview_bmp)
+        Dim g As Graphics = Graphics.FromImage(preview_bmp)
         g.CopyFromScreen(Display1Left, Display1Top, 0, 0, New Size(Display1Width, Display1Height))
         g.Dispose()
         Dim del_preview As New PreviewPicSafe(AddressOf UpdatePreview)
@@ -743,9 +729,6 @@ Public Class frmCommand
 
     Private Sub BackgroundUsr_DoWork(sender As Object, e As System.ComponentModel.DoWorkEventArgs) Handles BackgroundUsr.DoWork
         Dim _Upload As New Chilkat.Upload
-        Dim client As New System.Net.WebClient
-
-        Dim strUploadResult As String = ""
 
         _Upload.AddFileReference("file", strLocalUsrPath)
 

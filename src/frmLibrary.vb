@@ -147,8 +147,7 @@ Public Class frmLibrary
         End While
 
         If BackgroundUpload.CancellationPending = True Then
-            Dim d2 As New del_UploadComplete(AddressOf UploadComplete)
-            Invoke(d2, True, "")
+            Invoke(New del_UploadComplete(AddressOf UploadComplete), True, "")
             Exit Sub
         End If
 

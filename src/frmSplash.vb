@@ -66,7 +66,7 @@ Public NotInheritable Class frmSplash
         frmCommand.Left = intCommandLeft
 
         'Check the command state
-        If My.Settings.CommandState <> 1 Then
+        If My.Settings.CommandState <> FormWindowState.Minimized Then
             frmCommand.WindowState = CType(My.Settings.CommandState, FormWindowState)
 
             'Check location, top and size

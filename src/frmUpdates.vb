@@ -42,8 +42,7 @@ Public Class frmUpdates
             xmlObject.LoadXml(UpdateInfo)
 
             UpdateTitle = xmlObject.GetElementsByTagName("title").Item(0).InnerText
-            Dim v As Version = New Version(xmlObject.GetElementsByTagName("version").Item(0).InnerText)
-            UpdateVersion = v
+            UpdateVersion = New Version(xmlObject.GetElementsByTagName("version").Item(0).InnerText)
             UpdateDesc = xmlObject.GetElementsByTagName("desc").Item(0).InnerText
             UpdateUrl = xmlObject.GetElementsByTagName("url").Item(0).InnerText
 

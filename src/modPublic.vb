@@ -165,7 +165,7 @@ Module modPublic
 
         Dim endTime As Date
 
-        endTime = Now.AddSeconds(1.1574074074074073E-05).AddSeconds(dblSecs)
+        endTime = Now.AddSeconds(dblSecs)
         Do Until Now > endTime
             Application.DoEvents()
         Loop
@@ -179,10 +179,8 @@ Module modPublic
             dteDate = DateAdd(DateInterval.Hour, -1, dteDate)
         End If
 
-        Dim intUnixTime As String = DateDiff(DateInterval.Second, #1/1/1970#, dteDate, _
+        Return DateDiff(DateInterval.Second, #1/1/1970#, dteDate, _
             FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
-
-        Return intUnixTime
     End Function
 
 End Module
