@@ -175,9 +175,6 @@ Module modPublic
     Public Function TimeToUnix(ByVal dteDate As DateTime) As String
 
         dteDate = dteDate.ToUniversalTime()
-        If dteDate.IsDaylightSavingTime Then
-            dteDate = DateAdd(DateInterval.Hour, -1, dteDate)
-        End If
 
         Return DateDiff(DateInterval.Second, #1/1/1970#, dteDate, _
             FirstDayOfWeek.Sunday, FirstWeekOfYear.Jan1)
