@@ -534,9 +534,8 @@ Public Class frmCommand
     Public Function GetMD5(ByVal filePath As String)
         Dim hash As Byte()
         Dim md5 As New MD5CryptoServiceProvider
-        Dim fs As FileStream
+        Dim fs As New FileStream(filePath, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
 
-        fs = New FileStream(filePath, FileMode.Open, FileAccess.Read, FileShare.Read, 8192)
         md5.ComputeHash(fs)
         fs.Close()
 
